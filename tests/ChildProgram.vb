@@ -12,7 +12,7 @@ Module ChildProgram
         Dim objForm As New SyvoVioMainFormBase()
         Select Case args(0)
             Case "secured"
-                Console.Write(TELNODOR.Instance.DebugMode)
+                Console.Write(TELNODOR.Instance Is Nothing)
             Case "ui"
                 Dim objTimer As New Timer() With {.Interval = 100, .Enabled = True}
                 AddHandler objTimer.Tick, AddressOf ThrowWrapped

@@ -121,7 +121,9 @@ Public Class ExtensionTests
             Assert.Equal(FlatStyle.Flat, objLabel.FlatStyle)
             Assert.Equal(FlatStyle.Flat, objButton.FlatStyle)
 
-            objMainForm.Controls.Add(New Button())
+            Dim objMainButton As New Button()
+            objMainForm.Controls.Add(objMainButton)
+            Assert.Equal(FlatStyle.Flat, objMainButton.FlatStyle)
             Assert.Equal(FlatStyle.Standard, Find(Of Label)(objMainForm, "lblTopPanelExtensionName").FlatStyle)
         End Using
     End Sub
@@ -148,7 +150,6 @@ Public Class ExtensionTests
         objTable.Columns.Add("Actief", GetType(Boolean))
         objTable.Columns.Add("Datum", GetType(Date))
         objTable.Rows.Add("A1", "Bout", 12, 0.25, True, New Date(2026, 3, 1))
-        objTable.Rows.Add("A2", "Moer", 40, 0.1, False, New Date(2026, 4, 2))
         Dim objDataSet As New DataSet()
         objDataSet.Tables.Add(objTable)
         Dim strPath As String = Path.Combine(Path.GetTempPath(), "SyvoVioTests.xml")
@@ -157,29 +158,7 @@ Public Class ExtensionTests
     End Sub
 
     <Fact>
-    Public Sub TableSeeksAndReadsTypedFieldsAndOtherTypesAsEmpty()
-        WriteDataFile()
-        Connect()
-        Dim objTable As New TELNODORTable("Artikel", "Code")
-        Assert.False(objTable.Seek("A9"))
-        Assert.True(objTable.Seek("A2"))
-        Assert.Equal("Moer", objTable.GetStr("Naam"))
-        Assert.Equal(40, objTable.GetInt("Aantal"))
-        Assert.Equal(0.1, objTable.GetDbl("Prijs"))
-        Assert.False(objTable.GetBool("Actief"))
-        Assert.Equal(New Date(2026, 4, 2), objTable.GetDateTime("Datum"))
-        Assert.True(objTable.Seek("A1"))
-        Assert.True(objTable.GetBool("Actief"))
-
-        Assert.Equal("", objTable.GetStr("Aantal"))
-        Assert.Equal(0, objTable.GetInt("Prijs"))
-        Assert.Equal(0.0, objTable.GetDbl("Aantal"))
-        Assert.False(objTable.GetBool("Naam"))
-        Assert.Equal(Date.MinValue, objTable.GetDateTime("Naam"))
-    End Sub
-
-    <Fact>
-    Public Sub TableAppendsAndEditsRecords()
+    Public Sub TableAppendsAndEditsRecordsThatReadBackTyped()
         WriteDataFile()
         Connect()
         Dim objTable As New TELNODORTable("Artikel", "Code")
@@ -197,6 +176,7 @@ Public Class ExtensionTests
         objTable.Post()
 
         Dim objReread As New TELNODORTable("Artikel", "Code")
+        Assert.False(objReread.Seek("A9"))
         Assert.True(objReread.Seek("A3"))
         Assert.Equal("Ring", objReread.GetStr("Naam"))
         Assert.Equal(7, objReread.GetInt("Aantal"))
@@ -205,5 +185,18 @@ Public Class ExtensionTests
         Assert.Equal(New Date(2026, 5, 3), objReread.GetDateTime("Datum"))
         Assert.True(objReread.Seek("A1"))
         Assert.Equal(11, objReread.GetInt("Aantal"))
+    End Sub
+
+    <Fact>
+    Public Sub TableReadsAValueOfAnotherTypeAsTheGettersEmptyValue()
+        WriteDataFile()
+        Connect()
+        Dim objTable As New TELNODORTable("Artikel", "Code")
+        Assert.True(objTable.Seek("A1"))
+        Assert.Equal("", objTable.GetStr("Aantal"))
+        Assert.Equal(0, objTable.GetInt("Prijs"))
+        Assert.Equal(0.0, objTable.GetDbl("Aantal"))
+        Assert.False(objTable.GetBool("Naam"))
+        Assert.Equal(Date.MinValue, objTable.GetDateTime("Naam"))
     End Sub
 End Class
