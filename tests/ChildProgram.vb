@@ -1,8 +1,8 @@
 Imports SyvoVio
 
 ''' <summary>
-''' Started by the tests as a child process "mono Tests.exe CASE host 3", since a refusal or an error
-''' report ends the process, which the test host must survive.
+''' Started by the tests as a child process "mono Tests.exe CASE host 3" (or "CASE" alone), since a
+''' refusal or an error report ends the process, which the test host must survive.
 ''' </summary>
 Module ChildProgram
     Sub Main(ByVal args As String())
@@ -16,6 +16,12 @@ Module ChildProgram
             Case "ui"
                 Dim objTimer As New Timer() With {.Interval = 100, .Enabled = True}
                 AddHandler objTimer.Tick, AddressOf ThrowWrapped
+            Case "unthrown"
+                Dim objTimer As New Timer() With {.Interval = 100, .Enabled = True}
+                AddHandler objTimer.Tick, Sub() Throw New InvalidOperationException("outer", New ArgumentException("inner"))
+            Case "one"
+                Console.Write(TELNODOR.Instance.DebugMode)
+                Return
             Case "domain"
                 AddHandler objForm.Shown, Sub() Call New Threading.Thread(Sub() Throw New ArgumentException("thread")).Start()
         End Select

@@ -68,6 +68,8 @@ Public Class ExtensionTests
         Connect()
         Assert.False(TELNODOR.Instance.DebugMode)
         Assert.Equal("Plan-de-CAMpagne uitbreiding", TELNODOR.EXTENSION_NAME)
+        Dim strError As String = Nothing
+        Assert.Equal("0:False", Run("Tests.exe", "one", strError))
     End Sub
 
     <Fact>
@@ -130,6 +132,7 @@ Public Class ExtensionTests
 
     <Theory>
     <InlineData("ui", "Message: outer", "Message: inner")>
+    <InlineData("unthrown", "Message: outer", "Message: inner")>
     <InlineData("domain", "Message: thread", "Type: System.ArgumentException")>
     Public Sub UnhandledErrorIsReportedToTheHostAndEndsTheProcess(ByVal strCase As String, ByVal strReport1 As String, ByVal strReport2 As String)
         Dim strError As String = Nothing

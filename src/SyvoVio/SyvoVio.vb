@@ -145,8 +145,8 @@ Public Class TELNODOR
             Dim Args() As String = System.Environment.GetCommandLineArgs()
 
             ' Outside debug mode the third command-line argument picks the host interface to bind:
-            ' "1" to "5" select a numbered CLSID, and any other value selects the unnumbered one.
-            ' At least two arguments after the executable path are expected here.
+            ' "1" to "5" select a numbered CLSID, and any other value, or none, selects the unnumbered one.
+            If Args.Length < 3 Then ReDim Preserve Args(2)
             If Args(2) = "1" Then
                 Me.objTelnodorApplication = CType(Activator.CreateInstance(Marshal.GetTypeFromCLSID(New Guid("8310546C-3E7F-4552-A25E-9B506CD75602"))), JALRITRA.TELNODORApplication_1)
 
@@ -285,7 +285,7 @@ Public Class TELNODOR
 
         Dim strError As String = ""
         strError &= "Source: " & ex.Source & vbCrLf & vbCrLf
-        strError &= "TargetSite: " & ex.TargetSite.ToString & vbCrLf & vbCrLf
+        strError &= "TargetSite: " & ex.TargetSite?.ToString & vbCrLf & vbCrLf
         strError &= "Type: " & ex.GetType().ToString() & vbCrLf & vbCrLf
         strError &= "Message: " & ex.Message & vbCrLf & vbCrLf
         strError &= "StackTrace: " & vbCrLf & vbCrLf & ex.StackTrace & vbCrLf & vbCrLf
@@ -298,7 +298,7 @@ Public Class TELNODOR
                         "- Original exception : -" & vbCrLf &
                         "------------------------" & vbCrLf & vbCrLf
             strError &= "Source: " & baseEx.Source & vbCrLf & vbCrLf
-            strError &= "TargetSite: " & baseEx.TargetSite.ToString & vbCrLf & vbCrLf
+            strError &= "TargetSite: " & baseEx.TargetSite?.ToString & vbCrLf & vbCrLf
             strError &= "Type: " & baseEx.GetType().ToString() & vbCrLf & vbCrLf
             strError &= "Message: " & baseEx.Message & vbCrLf & vbCrLf
             strError &= "StackTrace: " & vbCrLf & vbCrLf & baseEx.StackTrace & vbCrLf & vbCrLf
