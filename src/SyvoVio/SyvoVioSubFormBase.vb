@@ -22,15 +22,15 @@ Friend Module FormStyle
             Exit Sub
         End If
 
-        Const FAT_STYLE As FlatStyle = FlatStyle.Flat
+        Const FLAT_STYLE As FlatStyle = FlatStyle.Flat
 
         If TypeOf objContainer Is Label Then
             Dim lblControl As Label = DirectCast(objContainer, Label)
-            lblControl.FlatStyle = FAT_STYLE
+            lblControl.FlatStyle = FLAT_STYLE
 
         ElseIf TypeOf objContainer Is Button Then
             Dim bttnControl As Button = DirectCast(objContainer, Button)
-            bttnControl.FlatStyle = FAT_STYLE
+            bttnControl.FlatStyle = FLAT_STYLE
 
         End If
 
