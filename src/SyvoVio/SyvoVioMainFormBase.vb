@@ -159,16 +159,12 @@ Public Class SyvoVioMainFormBase
     Private Sub UnhandledExceptionHandler(sender As Object, e As UnhandledExceptionEventArgs)
         If Me.DesignMode Then Exit Sub
 
-        Dim objException As Exception = DirectCast(e.ExceptionObject, Exception)
-
-        TELNODOR.Instance.RaiseUnhandledExceptionError(objException)
+        TELNODOR.Instance.RaiseUnhandledExceptionError(DirectCast(e.ExceptionObject, Exception))
     End Sub
     Private Sub UnhandledThreadExceptionHandler(sender As Object, e As Threading.ThreadExceptionEventArgs)
         If Me.DesignMode Then Exit Sub
 
-        Dim objException As Exception = e.Exception
-
-        TELNODOR.Instance.RaiseUnhandledExceptionError(objException)
+        TELNODOR.Instance.RaiseUnhandledExceptionError(e.Exception)
     End Sub
 
     ''' <summary>

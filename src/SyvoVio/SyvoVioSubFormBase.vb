@@ -25,12 +25,10 @@ Friend Module FormStyle
         Const FLAT_STYLE As FlatStyle = FlatStyle.Flat
 
         If TypeOf objContainer Is Label Then
-            Dim lblControl As Label = DirectCast(objContainer, Label)
-            lblControl.FlatStyle = FLAT_STYLE
+            DirectCast(objContainer, Label).FlatStyle = FLAT_STYLE
 
         ElseIf TypeOf objContainer Is Button Then
-            Dim bttnControl As Button = DirectCast(objContainer, Button)
-            bttnControl.FlatStyle = FLAT_STYLE
+            DirectCast(objContainer, Button).FlatStyle = FLAT_STYLE
 
         End If
 
